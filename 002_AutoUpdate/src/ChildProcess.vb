@@ -25,8 +25,9 @@ Module ChildProcess
         Try
             proc.Start()
 
-            ' Pumps messages so the caller's interface stays alive until the new process responds.
-            While proc.Responding = False
+            ' Pumps messages so the caller's interface stays alive until the new process responds;
+            ' one with no main window counts as responding.
+            While proc.Responding = False AndAlso proc.MainWindowHandle <> IntPtr.Zero
                 Application.DoEvents()
             End While
         Catch ex As Exception
@@ -46,7 +47,7 @@ Module ChildProcess
         Try
             proc.Start()
 
-            While proc.Responding = False
+            While proc.Responding = False AndAlso proc.MainWindowHandle <> IntPtr.Zero
                 Application.DoEvents()
             End While
 
