@@ -51,42 +51,42 @@ namespace AxTOGGLELib
 
         internal void RaiseOnMouseUpEvent(object sender, _DToggleEvents_MouseUpEvent e)
         {
-            if (MouseUpEvent != null) MouseUpEvent(sender, e);
+            MouseUpEvent?.Invoke(sender, e);
         }
 
         internal void RaiseOnMouseMoveEvent(object sender, _DToggleEvents_MouseMoveEvent e)
         {
-            if (MouseMoveEvent != null) MouseMoveEvent(sender, e);
+            MouseMoveEvent?.Invoke(sender, e);
         }
 
         internal void RaiseOnMouseDownEvent(object sender, _DToggleEvents_MouseDownEvent e)
         {
-            if (MouseDownEvent != null) MouseDownEvent(sender, e);
+            MouseDownEvent?.Invoke(sender, e);
         }
 
         internal void RaiseOnKeyUpEvent(object sender, _DToggleEvents_KeyUpEvent e)
         {
-            if (KeyUpEvent != null) KeyUpEvent(sender, e);
+            KeyUpEvent?.Invoke(sender, e);
         }
 
         internal void RaiseOnKeyPressEvent(object sender, _DToggleEvents_KeyPressEvent e)
         {
-            if (KeyPressEvent != null) KeyPressEvent(sender, e);
+            KeyPressEvent?.Invoke(sender, e);
         }
 
         internal void RaiseOnKeyDownEvent(object sender, _DToggleEvents_KeyDownEvent e)
         {
-            if (KeyDownEvent != null) KeyDownEvent(sender, e);
+            KeyDownEvent?.Invoke(sender, e);
         }
 
         internal void RaiseOnDblClick(object sender, EventArgs e)
         {
-            if (DblClick != null) DblClick(sender, e);
+            DblClick?.Invoke(sender, e);
         }
 
         internal void RaiseOnClickEvent(object sender, EventArgs e)
         {
-            if (ClickEvent != null) ClickEvent(sender, e);
+            ClickEvent?.Invoke(sender, e);
         }
     }
 }

@@ -11,10 +11,8 @@ namespace AxTOGGLELib
 
     public class _DToggleEvents_MouseUpEvent
     {
-        public short button;
-        public short shift;
-        public int x;
-        public int y;
+        public short button, shift;
+        public int x, y;
 
         public _DToggleEvents_MouseUpEvent(short button, short shift, int x, int y)
         {
@@ -24,10 +22,8 @@ namespace AxTOGGLELib
 
     public class _DToggleEvents_MouseMoveEvent
     {
-        public short button;
-        public short shift;
-        public int x;
-        public int y;
+        public short button, shift;
+        public int x, y;
 
         public _DToggleEvents_MouseMoveEvent(short button, short shift, int x, int y)
         {
@@ -37,10 +33,8 @@ namespace AxTOGGLELib
 
     public class _DToggleEvents_MouseDownEvent
     {
-        public short button;
-        public short shift;
-        public int x;
-        public int y;
+        public short button, shift;
+        public int x, y;
 
         public _DToggleEvents_MouseDownEvent(short button, short shift, int x, int y)
         {
@@ -50,8 +44,7 @@ namespace AxTOGGLELib
 
     public class _DToggleEvents_KeyUpEvent
     {
-        public short keyCode;
-        public short shift;
+        public short keyCode, shift;
 
         public _DToggleEvents_KeyUpEvent(short keyCode, short shift)
         {
@@ -61,8 +54,7 @@ namespace AxTOGGLELib
 
     public class _DToggleEvents_KeyDownEvent
     {
-        public short keyCode;
-        public short shift;
+        public short keyCode, shift;
 
         public _DToggleEvents_KeyDownEvent(short keyCode, short shift)
         {

@@ -3,7 +3,9 @@ Module Program
     Public Sub Main(ByVal args() As String)
         Dim ProgramName As String = IO.Path.GetFileNameWithoutExtension(args(0))
         Dim info As New com.cytetro.www.UpdateInfo
-        info.Url = Configuration.ConfigurationManager.AppSettings("UpdateInfoUrl")
+        ' Read from the file itself: once System.Web.Services has started, Mono answers AppSettings
+        ' from its web configuration, which is empty in any AppDomain but the first.
+        info.Url = Configuration.ConfigurationManager.OpenExeConfiguration(Configuration.ConfigurationUserLevel.None).AppSettings.Settings("UpdateInfoUrl").Value
 
         Dim BuildNo As String = info.BuildNo(ProgramName)
         If Val(BuildNo) <= Val(args(1)) Then Exit Sub
