@@ -21,15 +21,20 @@ Public Class AutoUpdateTests
         Return WaitFor(Function() Process.GetProcessesByName("demo").Count(Function(p) procs.Any(Function(q) q.Id = p.Id)) = procs.Length)
     End Function
 
+    Private Shared Function Check(ByVal ParamArray args() As String) As Threading.Thread
+        Dim thread As New Threading.Thread(Sub() AutoUpdate.Program.Main(args)) With {.IsBackground = True}
+        thread.Start()
+        Return thread
+    End Function
+
     <Fact>
     Public Sub CheckEndsWithoutAWordUnlessTheBuildIsNewerThenAsks()
-        AutoUpdate.Program.Main({"/opt/unknown.exe", "0"})
-        AutoUpdate.Program.Main({Service.DemoPath, "7"})
-        AutoUpdate.Program.Main({Service.DemoPath, "10"})
+        Assert.True(Check("/opt/unknown.exe", "0").Join(10000))
+        Assert.True(Check(Service.DemoPath, "7").Join(10000))
+        Assert.True(Check(Service.DemoPath, "10").Join(10000))
         Assert.Empty(Application.OpenForms)
 
-        Dim check As New Threading.Thread(Sub() AutoUpdate.Program.Main({Service.DemoPath, "6"}))
-        check.Start()
+        Dim asking As Threading.Thread = Check(Service.DemoPath, "6")
         Assert.True(WaitFor(Function() Application.OpenForms.Count > 0))
         Dim box As Form = Application.OpenForms(0)
         Assert.Equal("demo 7", box.Text)
@@ -40,7 +45,7 @@ Public Class AutoUpdateTests
 
         Dim no As Button = box.Controls.OfType(Of Button)().Single(Function(b) b.Text = "No")
         box.Invoke(Sub() no.PerformClick())
-        Assert.True(check.Join(10000))
+        Assert.True(asking.Join(10000))
         Assert.False(IO.File.Exists(Service.SetupMark))
     End Sub
 
