@@ -51,13 +51,15 @@ Public Class AutoUpdateTests
 
     <Fact>
     Public Sub InstallEndsTheProgramRunsTheDownloadedSetupToItsEndAndRestartsTheProgram()
+        Dim downloaded As String = IO.Path.Combine(IO.Path.GetTempPath(), "demo-setup.exe")
+        IO.File.Delete(downloaded)
         Dim old As Process = Process.Start(Service.DemoPath)
         Assert.True(Running(old))
 
         AutoUpdate.Program.Install(New AutoUpdate.com.cytetro.www.UpdateInfo With {.Url = UpdateService.Url}, "demo", Service.DemoPath)
 
         Assert.True(old.WaitForExit(5000))
-        Assert.True(IO.File.Exists(IO.Path.Combine(IO.Path.GetTempPath(), "demo-setup.exe")))
+        Assert.True(IO.File.Exists(downloaded))
         Assert.True(IO.File.Exists(Service.SetupMark))
         Assert.True(WaitFor(Function() Process.GetProcessesByName("demo").Any(Function(p) p.Id <> old.Id)))
     End Sub
