@@ -25,9 +25,9 @@ Module ChildProcess
         Try
             proc.Start()
 
-            ' Pumps messages so the caller's interface stays alive until the new process responds;
-            ' one with no main window counts as responding.
-            While proc.Responding = False AndAlso proc.MainWindowHandle <> IntPtr.Zero
+            ' Pumps messages so the caller's interface stays alive until the new process responds
+            ' or ends; one with no main window counts as responding.
+            While proc.HasExited = False AndAlso proc.Responding = False AndAlso proc.MainWindowHandle <> IntPtr.Zero
                 Application.DoEvents()
             End While
         Catch ex As Exception
@@ -47,7 +47,7 @@ Module ChildProcess
         Try
             proc.Start()
 
-            While proc.Responding = False AndAlso proc.MainWindowHandle <> IntPtr.Zero
+            While proc.HasExited = False AndAlso proc.Responding = False AndAlso proc.MainWindowHandle <> IntPtr.Zero
                 Application.DoEvents()
             End While
 
@@ -55,6 +55,8 @@ Module ChildProcess
             If WaitForExit = True Then proc.WaitForExit()
         Catch ex As Exception
             Return False
+        Finally
+            proc.Dispose()
         End Try
 
         Return True

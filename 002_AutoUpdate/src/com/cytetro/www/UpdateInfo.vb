@@ -18,7 +18,7 @@ Namespace com.cytetro.www
         
         Public Sub New()
             MyBase.New
-            Me.Url = "http://www.cytetro.com/AutoUpdate/UpdateInfo.asmx"
+            Me.Url = "https://www.cytetro.com/AutoUpdate/UpdateInfo.asmx"
         End Sub
         
         <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://tempuri.org/AutoUpdate/UpdateInfo/BuildNo", RequestNamespace:="http://tempuri.org/AutoUpdate/UpdateInfo", ResponseNamespace:="http://tempuri.org/AutoUpdate/UpdateInfo", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
