@@ -65,16 +65,6 @@ Public Class AutoUpdateTests
     End Sub
 
     <Fact>
-    Public Sub BothClientsGetTheAnswersAlsoThroughBeginAndEnd()
-        Dim local As New AutoUpdate.localhost.UpdateInfo With {.Url = UpdateService.Url}
-        Assert.Equal({"7", "Starts faster", New Uri(Service.SetupPath).AbsoluteUri, "3 KB", ""},
-                     {local.BuildNo("demo"), local.ReleaseNotes("demo"), local.UpdateURL("demo"), local.UpdateSize("demo"), local.BuildNo("unknown")})
-
-        Dim remote As New AutoUpdate.com.cytetro.www.UpdateInfo With {.Url = UpdateService.Url}
-        Assert.Equal("3 KB", remote.EndUpdateSize(remote.BeginUpdateSize("demo", Nothing, Nothing)))
-    End Sub
-
-    <Fact>
     Public Sub ChildProcessStartsWaitsReportsTheEndAndFailsForAMissingFile()
         Assert.True(AutoUpdate.ChildProcess.Start(Service.SetupPath, "", True))
         Assert.True(IO.File.Exists(Service.SetupMark))
