@@ -79,14 +79,14 @@ namespace AxTOGGLELib
 
         public virtual void DblClick()
         {
-            EventArgs e = new System.EventArgs();
+            EventArgs e = new EventArgs();
 
             parent.RaiseOnDblClick(parent, e);
         }// DblClick
 
         public virtual void Click()
         {
-            EventArgs e = new System.EventArgs();
+            EventArgs e = new EventArgs();
 
             parent.RaiseOnClickEvent(parent, e);
         }// Click
