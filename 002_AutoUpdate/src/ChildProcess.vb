@@ -8,7 +8,7 @@ Module ChildProcess
     Public Function Start(ByVal ProcName As String, ByVal args As String, Optional ByVal ExitHandler As EventHandler = Nothing) As Boolean
         Dim proc As New Process
 
-        If (ExitHandler Is Nothing = False) Then
+        If ExitHandler IsNot Nothing Then
             Try
                 AddHandler proc.Exited, ExitHandler
                 ' Without this Exited never fires; with no SynchronizingObject set, the handler
@@ -52,7 +52,7 @@ Module ChildProcess
             End While
 
             ' Blocks without pumping messages.
-            If WaitForExit = True Then proc.WaitForExit()
+            If WaitForExit Then proc.WaitForExit()
         Catch ex As Exception
             Return False
         Finally
